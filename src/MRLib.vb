@@ -6,7 +6,7 @@ Module MRLib
     ''' Texture and score files are resolved against the folder that holds the running assembly.
     ''' </summary>
     Public Function GetAPP_Path() As String
-        Return IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        Return IO.Path.GetDirectoryName(New Uri(Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
     End Function
 
     Public Function Load_Textures(ByVal XDevice As Device, ByVal str1 As String) As Texture
