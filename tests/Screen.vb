@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Drives the program as a user does: taps and keys go through the form's own handlers, and the
 ''' private state and the back buffer that the program drew are read by reflection.

@@ -3,9 +3,6 @@
 ' window's client area; Clear, Sprite and Font draw into it with System.Drawing and Present paints
 ' it onto the window. Render states are kept but change nothing.
 
-Imports System.Drawing
-Imports System.Windows.Forms
-
 Namespace Microsoft.WindowsMobile.DirectX.Direct3D
 
     Public Enum DeviceType

@@ -1,8 +1,6 @@
 ' Stand-in for the managed Direct3D Mobile API of Windows Mobile (Microsoft.WindowsMobile.DirectX.Direct3D):
 ' a sprite draws textures straight into its device's back buffer, and the font draws text there.
 
-Imports System.Drawing
-
 Namespace Microsoft.WindowsMobile.DirectX.Direct3D
 
     <Flags()> Public Enum SpriteFlags

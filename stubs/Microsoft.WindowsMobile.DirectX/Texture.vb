@@ -1,8 +1,6 @@
 ' Stand-in for the managed Direct3D Mobile API of Windows Mobile (Microsoft.WindowsMobile.DirectX.Direct3D):
 ' a texture is a bitmap, decoded by TextureLoader with System.Drawing.
 
-Imports System.Drawing
-
 Namespace Microsoft.WindowsMobile.DirectX.Direct3D
 
     Public Enum Usage
