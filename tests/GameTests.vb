@@ -178,6 +178,22 @@ Public Class GameTests
     End Sub
 
     <Fact>
+    Public Sub Bases_ShootFromAboveTheShipAndDieForThirtyPoints()
+        Dim g As Game_Structure = Game(StartGame())
+        g.Bases_New()
+        Dim base As Enemy_Info = CType(Field(g, "Bases"), Enemy_Info())(0)
+        base.X = CInt(Field(g, "Xnav"))
+        base.Y = 98
+        g.Bases_Move()
+        Assert.Equal(1, CType(Field(g, "BadBombs"), Bombs_Class()).Count(Function(b) b.possessor = 200 And b.State = 1))
+        base.Shield = 0
+        CType(Field(g, "Bombs"), Bombs_Class())(0).SetBomb(base.X + 40, base.Y + 40, 0, 0, 0)
+        g.MyBombs_check_To_Bases()
+        Assert.Equal(20, base.dead)
+        Assert.Equal(30, g.Get_punti())
+    End Sub
+
+    <Fact>
     Public Sub EnemyBombs_EachOwnerIsCappedButTheBossIsNot()
         Dim g As Game_Structure = Game(StartGame())
         Dim bombs() As Bombs_Class = CType(Field(g, "BadBombs"), Bombs_Class())
