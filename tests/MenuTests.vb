@@ -3,12 +3,8 @@ Public Class MenuTests
 
     <Fact>
     Public Sub Start_ShowsTheMenuSlidingInWithTheTrialLine()
-        Dim frm As New SpaceBr1()
-        frm.ClientSize = New Size(480, 640)
-        Assert.True(frm.InitializeGraphics())
-        frm.Timer1.Enabled = False
+        Dim frm As SpaceBr1 = StartMenu(1)
         Dim buttons() As MRSpaceBR1_Main.MRButton = CType(Field(frm, "MRB"), MRSpaceBR1_Main.MRButton())
-        frm.GameRender()
         Assert.Equal(-190, buttons(0).X)
         Assert.Equal(380, buttons(1).X)
         Render(frm, 19)

@@ -16,15 +16,15 @@ Module Screen
 
     ''' <summary>
     ''' A started program: the form at the playfield's size with Direct3D initialised and the
-    ''' menu buttons slid in.
+    ''' menu drawn for some frames, by default until its buttons have slid in.
     ''' </summary>
-    Public Function StartMenu() As SpaceBr1
+    Public Function StartMenu(Optional ByVal frames As Integer = 20) As SpaceBr1
         Dim frm As New SpaceBr1()
         frm.ClientSize = New Size(480, 640)
         Assert.True(frm.InitializeGraphics())
         ' The test draws each frame itself.
         frm.Timer1.Enabled = False
-        Render(frm, 20)
+        Render(frm, frames)
         Return frm
     End Function
 
