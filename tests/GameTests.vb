@@ -1,8 +1,8 @@
 Public Class GameTests
     Inherits ProgramFiles
 
-    Private Shared Function Visible(ByVal aliens() As Enemy_Info) As Enemy_Info()
-        Return aliens.Where(Function(a) a.Visible).ToArray()
+    Private Shared Function VisibleAliens(ByVal g As Game_Structure) As Enemy_Info()
+        Return CType(Field(g, "Ben"), Enemy_Info()).Where(Function(a) a.Visible).ToArray()
     End Function
 
     <Fact>
@@ -34,7 +34,7 @@ Public Class GameTests
 
         Render(frm, 99)
         Assert.Equal(1, Field(g, "MRfases"))
-        Assert.Equal(5, Visible(CType(Field(g, "Ben"), Enemy_Info())).Length)
+        Assert.Equal(5, VisibleAliens(g).Length)
     End Sub
 
     <Fact>
@@ -48,7 +48,7 @@ Public Class GameTests
         Threading.Thread.Sleep(2100)
         Render(frm, 15)
         Assert.Equal(1, Field(g, "NumMy_Destructive_Bombs"))
-        Assert.All(Visible(CType(Field(g, "Ben"), Enemy_Info())), Sub(a) Assert.True(a.dead > 0))
+        Assert.All(VisibleAliens(g), Sub(a) Assert.True(a.dead > 0))
         Assert.Equal(2, CType(Field(g, "Bases"), Enemy_Info()).Count(Function(b) b.dead = 20))
         Assert.Equal(60, g.Get_punti())
     End Sub
@@ -63,7 +63,7 @@ Public Class GameTests
         SetField(g, "tim1", Date.Now.AddSeconds(-5))
         Render(frm, 20)
         Assert.Equal(5, g.superBomb)
-        Assert.All(Visible(CType(Field(g, "Ben"), Enemy_Info())), Sub(a) Assert.Equal(0, a.dead))
+        Assert.All(VisibleAliens(g), Sub(a) Assert.Equal(0, a.dead))
     End Sub
 
     <Fact>
@@ -165,7 +165,7 @@ Public Class GameTests
     Public Sub Aliens_DieOnTheHitPastTheirShieldAndScoreByType()
         Dim g As Game_Structure = Game(StartGame())
         g.Enemy_Add_new_one(1, 1, 3)
-        Dim alien As Enemy_Info = Visible(CType(Field(g, "Ben"), Enemy_Info()))(0)
+        Dim alien As Enemy_Info = VisibleAliens(g)(0)
         Dim shot As Bombs_Class = CType(Field(g, "Bombs"), Bombs_Class())(0)
         For hit As Integer = 1 To 3
             Assert.Equal(0, alien.dead)
