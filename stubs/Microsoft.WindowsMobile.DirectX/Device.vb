@@ -1,7 +1,8 @@
 ' Stand-in for the managed Direct3D Mobile API of Windows Mobile (Microsoft.WindowsMobile.DirectX.Direct3D):
 ' only the members that SpaceBR1 calls. The device keeps one back-buffer bitmap the size of its
 ' window's client area; Clear, Sprite and Font draw into it with System.Drawing and Present paints
-' it onto the window. Render states are kept but change nothing.
+' it onto the window at the phone's pace of one frame per refresh of a 60 Hz screen. Render states
+' are kept but change nothing.
 
 Namespace Microsoft.WindowsMobile.DirectX.Direct3D
 
@@ -60,6 +61,8 @@ Namespace Microsoft.WindowsMobile.DirectX.Direct3D
 
         Private ReadOnly RenderWindow As Control
         Private BackBuffer As Bitmap
+        Private Shared ReadOnly RefreshPeriod As TimeSpan = TimeSpan.FromTicks(TimeSpan.TicksPerSecond \ 60)
+        Private ReadOnly SinceLastPresent As Stopwatch = Stopwatch.StartNew()
         Friend Surface As Graphics
 
         Public Sub New(ByVal adapter As Integer, ByVal renderType As DeviceType, ByVal renderWindow As Control, ByVal behaviorFlags As CreateFlags, ByVal presentationParameters As PresentParameters)
@@ -92,7 +95,14 @@ Namespace Microsoft.WindowsMobile.DirectX.Direct3D
             Surface.Clear(color)
         End Sub
 
+        ''' <summary>
+        ''' Like the default presentation interval, waits for the screen's next refresh: at most 60
+        ''' Presents a second, and no wait when the frame took longer than one refresh.
+        ''' </summary>
         Public Sub Present()
+            Dim wait As TimeSpan = RefreshPeriod - SinceLastPresent.Elapsed
+            If wait > TimeSpan.Zero Then Threading.Thread.Sleep(wait)
+            SinceLastPresent.Restart()
             Using windowGraphics As Graphics = RenderWindow.CreateGraphics()
                 windowGraphics.DrawImage(BackBuffer, 0, 0, BackBuffer.Width, BackBuffer.Height)
             End Using
