@@ -27,7 +27,8 @@ Public Class GameTests
         Press(frm, Keys.Down)
         Assert.Equal(0, g.move)
 
-        Press(frm, Keys.F23)
+        Press(frm, Keys.Enter)
+        Release(frm, Keys.Enter)
         frm.GameRender()
         Assert.False(g.Fire)
         Assert.Equal(1, CType(Field(g, "Bombs"), Bombs_Class())(0).State)

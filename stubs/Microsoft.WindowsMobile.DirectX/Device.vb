@@ -69,6 +69,7 @@ Namespace Microsoft.WindowsMobile.DirectX.Direct3D
             Me.RenderWindow = renderWindow
             NewBackBuffer()
             AddHandler renderWindow.Resize, AddressOf RenderWindow_Resize
+            ActionKey.Attach(renderWindow)
         End Sub
 
         Private Sub NewBackBuffer()
@@ -110,6 +111,7 @@ Namespace Microsoft.WindowsMobile.DirectX.Direct3D
 
         Public Sub Dispose() Implements IDisposable.Dispose
             RemoveHandler RenderWindow.Resize, AddressOf RenderWindow_Resize
+            ActionKey.Detach(RenderWindow)
             Surface.Dispose()
             BackBuffer.Dispose()
         End Sub
