@@ -52,7 +52,8 @@ Class Enemy_Info
     End Property
     ''' <summary>
     ''' The player position passed here steers nothing directly. MoveEnemy_Follow heads for
-    ''' XDes/yDes, and only type 2 copies xnav/ynav into them on arrival.
+    ''' XDes/yDes, and only type 2 copies xnav/ynav into them on arrival. Type 0 sweeps lane by
+    ''' lane: on arrival it heads for the other side (0 or 420) on a lane 20 px lower.
     ''' </summary>
     Public Sub MoveEnemy(ByVal xnav As Integer, ByVal ynav As Integer)
         Select Case Type_Alien
@@ -175,11 +176,10 @@ Class Enemy_Info
             If abssx < 50 Then
                 ' move unil at  end screen 
                 If Type_Alien = 0 Then
+                    XDes = xnav
                     yDes = yDes + 20
                     If yDes > 580 Then yDes = 40
-                End If
-
-                If Type_Alien = 2 Then
+                ElseIf Type_Alien = 2 Then
                     XDes = xnav
                     yDes = ynav
                 Else

@@ -36,6 +36,14 @@ Public Class GameTests
         Render(frm, 99)
         Assert.Equal(1, Field(g, "MRfases"))
         Assert.Equal(5, VisibleAliens(g).Length)
+
+        Dim alien As Enemy_Info = VisibleAliens(g)(0)
+        Dim lane As Integer = alien.yDes
+        alien.X = alien.XDes - 10
+        alien.Y = lane
+        frm.GameRender()
+        Assert.Equal(0, alien.XDes)
+        Assert.Equal(lane + 20, alien.yDes)
     End Sub
 
     <Fact>
