@@ -75,11 +75,10 @@ Module MRSCores
 
         If Not (IO.File.Exists(percorso)) Then Return False
 
-        Dim fx As IO.StreamReader = New IO.StreamReader(percorso)
+        Using fx As IO.StreamReader = New IO.StreamReader(percorso)
 
-        ' This starts with one empty slot, so an empty file leaves SCor holding a single Nothing
-        ' entry, which Save_Score skips.
-        ReDim SCor(0)
+        ' This starts with no slot, so an empty file leaves SCor empty.
+        ReDim SCor(-1)
 
         Dim ss As String
         Dim w1 As Integer = 0
@@ -98,7 +97,7 @@ Module MRSCores
         Loop
 
         OrdinaScore()
-        fx.Close()
+        End Using
 
         Return True
 

@@ -28,6 +28,14 @@ Public Class MenuTests
         Assert.Equal(0, WhitePixels(frm, New Rectangle(89, 549, 300, 20)))
         Tap(frm, 20, 600)
         Assert.Equal(0, Field(frm, "MainScreen"))
+
+        IO.File.WriteAllText(ScoreFile, "")
+        Render(frm, 20)
+        Tap(frm, 240, 295)
+        Assert.NotNull(Field(frm, "MRDevice"))
+        ADDCheckScore(700, 2)
+        Save_Score()
+        Assert.EndsWith("|700|2", IO.File.ReadAllLines(ScoreFile).Single())
     End Sub
 
     <Fact>
