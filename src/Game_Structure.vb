@@ -403,6 +403,10 @@ Class Game_Structure
             SPR_Pause = Nothing
             If SPR_Exit IsNot Nothing Then SPR_Exit.Dispose()
             SPR_Exit = Nothing
+            If Spr_info_up IsNot Nothing Then Spr_info_up.Dispose()
+            Spr_info_up = Nothing
+            If Spr_info_down IsNot Nothing Then Spr_info_down.Dispose()
+            Spr_info_down = Nothing
             If Game_Font_Lit IsNot Nothing Then Game_Font_Lit.Dispose()
             Game_Font_Lit = Nothing
             If Game_Font_Med IsNot Nothing Then Game_Font_Med.Dispose()
@@ -1020,7 +1024,7 @@ Class Game_Structure
                     BadBombs(i).possessor = pos
                     ' Shots spawned at Y 0 or less, or at 600 and beyond, are silent.
                     If Y1 > 0 And Y1 < 600 Then
-                        If BadBombs(i).Type = 0 Then
+                        If BadBombs(i).Type = 1 Then
                             Sound_Play(1)
                         Else
                             Sound_Play(2)
@@ -1290,7 +1294,6 @@ Class Game_Structure
                 Bases_New()
                 Bases_Counter = 0
             End If
-            Bases_Move()
             If MRfasesCounter > 0 Then
                 MRfasesCounter -= 1
                 ' Fases_Move runs exactly once, on the frame the countdown reaches 0.
@@ -1648,7 +1651,7 @@ Class Game_Structure
 
     ''' <summary>
     ''' Uses one smart bomb. Every live alien is killed without score, and every enemy bomb in
-    ''' flight or exploding restarts its explosion and loses its owner. Every visible base is
+    ''' flight or exploding restarts its explosion and loses its owner. Every live base is
     ''' destroyed for 30 points.
     ''' </summary>
     Sub Enemy_Explode()
@@ -1670,7 +1673,7 @@ Class Game_Structure
                 Next i
                 For i = 0 To MaxBases
 
-                    If Bases(i).Visible Then
+                    If Bases(i).Visible And Bases(i).dead = 0 Then
                         Bases(i).dead = 20
                         Punti = Punti + 30
                     End If

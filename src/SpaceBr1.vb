@@ -753,7 +753,7 @@ Partial Class SpaceBr1
 
             Case 3
 
-                If License.MR_CheckRect(XO, YO, MRB(5).X, MRB(5).y, Width, MRB(5).Height) Then
+                If License.MR_CheckRect(XO, YO, MRB(5).X, MRB(5).y, MRB(5).width, MRB(5).Height) Then
 
                     ResetButtons()
                     SaveSettings()
