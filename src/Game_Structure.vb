@@ -21,7 +21,7 @@ Class Game_Structure
     Dim tim2 As Date
 
     ''' <summary>
-    ''' 0 before the first wave, 1 to 14 for alien waves, 15 (NUMSTARS) for the boss, and 16 once it
+    ''' 0 before the first wave, 1 to 14 for alien waves, 15 for the boss, and 16 once it
     ''' is dead.
     ''' </summary>
     Dim MRfases As Integer 'indicates the fases of the game
@@ -37,10 +37,6 @@ Class Game_Structure
     Dim BackStatus As Integer = 0
     'stars variables
     Public Const NUMSTARS As Integer = 15
-    ''' <summary>
-    ''' NUMSTARS (15) is reused as the boss phase number, the base pool bound, a lost-life animation
-    ''' threshold and the late explosion cell. Changing the star count changes all of these.
-    ''' </summary>
     Dim StarSSS(NUMSTARS) As Stars
 
     Dim NumMy_Destructive_Bombs As Integer 'indicates the number of bombs that destroys all the alien in the screen
@@ -73,21 +69,16 @@ Class Game_Structure
     ''' <summary>
     ''' Slots 0 to 20; maxEnemy is the last index.
     ''' </summary>
-    Dim Ben(20) As Enemy_Info ' vector with descriptors for the enemy
+    Dim Ben(maxEnemy) As Enemy_Info ' vector with descriptors for the enemy
 
     Dim spr_Cattivo As Texture 'enemy spirtes
 
-    ''' <summary>
-    ''' maxBadBombs (25) is also the 25 px x offset between a ship or alien position and its
-    ''' sprite's top-left corner, in drawing and hit tests alike. Changing the enemy bomb pool size
-    ''' moves those too.
-    ''' </summary>
     Public Const maxBadBombs As Integer = 25
     Dim BadBombs(maxBadBombs) As Bombs_Class
 
 
     'base on the earth variables
-    Dim MaxBases As Integer = NUMSTARS
+    Dim MaxBases As Integer = 15
     ''' <summary>
     ''' Sixteen base slots, 0 to MaxBases.
     ''' </summary>
@@ -598,17 +589,17 @@ Class Game_Structure
             GameStatus_counter = GameStatus_counter - 1
             If GameStatus_counter = 44 Then Sound_Play(3)
             If GameStatus_counter > 45 Then
-                spr1.Draw(spr_Nave, Get_Sprite(4), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                spr1.Draw(spr_Nave, Get_Sprite(4), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
             ElseIf GameStatus_counter > 35 Then
-                spr1.Draw(spr_Nave, Get_Sprite(10), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                spr1.Draw(spr_Nave, Get_Sprite(10), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
             ElseIf GameStatus_counter > 30 Then
-                spr1.Draw(spr_Nave, Get_Sprite(11), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                spr1.Draw(spr_Nave, Get_Sprite(11), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
             ElseIf GameStatus_counter > 25 Then
-                spr1.Draw(spr_Nave, Get_Sprite(12), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                spr1.Draw(spr_Nave, Get_Sprite(12), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
             ElseIf GameStatus_counter > 20 Then
-                spr1.Draw(spr_Nave, Get_Sprite(13), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
-            ElseIf GameStatus_counter > NUMSTARS Then
-                spr1.Draw(spr_Nave, Get_Sprite(14), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                spr1.Draw(spr_Nave, Get_Sprite(13), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+            ElseIf GameStatus_counter > 15 Then
+                spr1.Draw(spr_Nave, Get_Sprite(14), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
             ElseIf Lives > 0 Then
                 Game_Font_BIG.DrawText(spr1, "You lost a life", New Rectangle(0, 320, 480, 60), DrawTextFormat.Center, System.Drawing.Color.White)
             End If
@@ -753,7 +744,7 @@ Class Game_Structure
     Sub Enemy_Reset()
         Try
             Dim i As Integer
-            For i = 0 To 20
+            For i = 0 To maxEnemy
                 Ben(i) = New Enemy_Info
                 Ben(i).Visible = False
                 Ben(i).dead = 0
@@ -819,12 +810,12 @@ Class Game_Structure
                     j = Ben(i).Get_Alien_type * 4 + Ben(i).Get_Alien_type_move
                     If Ben(i).dead = 0 Then
 
-                        spr1.Draw(spr_Cattivo, Get_Sprite_SX(j, 50, 60, 4), Vector3.Empty, New Vector3(Ben(i).X - maxBadBombs, Ben(i).Y - 37, 0), System.Drawing.Color.White.ToArgb)
+                        spr1.Draw(spr_Cattivo, Get_Sprite_SX(j, SprW, SprH, 4), Vector3.Empty, New Vector3(Ben(i).X - 25, Ben(i).Y - 37, 0), System.Drawing.Color.White.ToArgb)
 
                     Else
                         ' dead / 5 is a Double and is rounded when passed to Get_Sprite. dead 20
                         ' shows cell 10, and values near 0 show cell 14, the last explosion cell.
-                        spr1.Draw(spr_Nave, Get_Sprite(14 - Ben(i).dead / 5), Vector3.Empty, New Vector3(Ben(i).X - maxBadBombs, Ben(i).Y - 37, 0), System.Drawing.Color.White.ToArgb)
+                        spr1.Draw(spr_Nave, Get_Sprite(14 - Ben(i).dead / 5), Vector3.Empty, New Vector3(Ben(i).X - 25, Ben(i).Y - 37, 0), System.Drawing.Color.White.ToArgb)
                     End If
                 End If
             Next i
@@ -964,7 +955,7 @@ Class Game_Structure
                     End If
                 ElseIf Bombs(i).State > 1 Then
                     ' A state above 1 is an explosion advanced one step per draw: cell 14 for
-                    ' states 3 to 9, cell NUMSTARS from 10, and the slot is freed once the state
+                    ' states 3 to 9, cell 15 from 10, and the slot is freed once the state
                     ' passes 20. Because this runs in drawing, explosions also finish while
                     ' paused.
                     Bombs(i).State += 1
@@ -972,7 +963,7 @@ Class Game_Structure
                     If Bombs(i).State < 10 Then
                         spr1.Draw(spr_Bombs, Get_Sprite_bomb(14), Vector3.Empty, New Vector3(Bombs(i).x - 10, Bombs(i).Y - 10, 0), System.Drawing.Color.White.ToArgb)
                     Else
-                        spr1.Draw(spr_Bombs, Get_Sprite_bomb(NUMSTARS), Vector3.Empty, New Vector3(Bombs(i).x - 10, Bombs(i).Y - 10, 0), System.Drawing.Color.White.ToArgb)
+                        spr1.Draw(spr_Bombs, Get_Sprite_bomb(15), Vector3.Empty, New Vector3(Bombs(i).x - 10, Bombs(i).Y - 10, 0), System.Drawing.Color.White.ToArgb)
                     End If
                     If Bombs(i).State > 20 Then Bombs(i).State = 0
                 End If
@@ -1059,7 +1050,7 @@ Class Game_Structure
                     If BadBombs(i).State < 10 Then
                         spr1.Draw(spr_Bombs, Get_Sprite_bomb(14), Vector3.Empty, New Vector3(BadBombs(i).x - 10, BadBombs(i).Y - 10, 0), System.Drawing.Color.White.ToArgb)
                     Else
-                        spr1.Draw(spr_Bombs, Get_Sprite_bomb(NUMSTARS), Vector3.Empty, New Vector3(BadBombs(i).x - 10, BadBombs(i).Y - 10, 0), System.Drawing.Color.White.ToArgb)
+                        spr1.Draw(spr_Bombs, Get_Sprite_bomb(15), Vector3.Empty, New Vector3(BadBombs(i).x - 10, BadBombs(i).Y - 10, 0), System.Drawing.Color.White.ToArgb)
                     End If
 
                     If BadBombs(i).State > 20 Then BadBombs(i).State = 0
@@ -1080,7 +1071,7 @@ Class Game_Structure
                 If Ben(i1).Visible And Ben(i1).dead = 0 Then
                     For i = 0 To Num_MY_BOMBS ' for every bomb
                         If Bombs(i).State = 1 Then
-                            bol1 = MR_CheckRect(Bombs(i).x, Bombs(i).Y, Ben(i1).X - maxBadBombs, Ben(i1).Y - 37, SprW, SprH)
+                            bol1 = MR_CheckRect(Bombs(i).x, Bombs(i).Y, Ben(i1).X - 25, Ben(i1).Y - 37, SprW, SprH)
                             If bol1 Then
                                 ' Damage is (Type + 1) squared: 1, 4 or 9. MyBombs_Shot gives
                                 ' every shot type 0, so each hit costs 1, and an alien dies on the
@@ -1201,7 +1192,7 @@ Class Game_Structure
             If Invulnerable_Status <= 0 Then
                 For i = 0 To maxEnemy
                     If Ben(i).Visible And Ben(i).dead = 0 Then
-                        bol1 = MR_CheckRect(Xnav, yNav, Ben(i).X - maxBadBombs, Ben(i).Y - 37, SprW, SprH)
+                        bol1 = MR_CheckRect(Xnav, yNav, Ben(i).X - 25, Ben(i).Y - 37, SprW, SprH)
                         If bol1 Then
                             Sound_Play(3)
                             ' An alien that rams the ship is destroyed without score.
@@ -1228,7 +1219,7 @@ Class Game_Structure
             If Invulnerable_Status = 0 Then
                 For i = 0 To maxBadBombs
                     If BadBombs(i).State = 1 Then
-                        bol1 = MR_CheckRect(BadBombs(i).x, BadBombs(i).Y, Xnav - maxBadBombs, yNav - 37, SprW, SprH)
+                        bol1 = MR_CheckRect(BadBombs(i).x, BadBombs(i).Y, Xnav - 25, yNav - 37, SprW, SprH)
                         If bol1 Then
                             BadBombs(i).State = 2
                             BadBombs(i).possessor = -1
@@ -1275,7 +1266,7 @@ Class Game_Structure
             ' Waves 1 to 14 advance only when no alien is visible and no countdown is running; the
             ' next wave then follows 50 frames later. Phase 0 is left to the 100-frame countdown
             ' set in Level_Start.
-            If MRfases > 0 And MRfases < NUMSTARS Then
+            If MRfases > 0 And MRfases < 15 Then
                 If MRfasesCounter = 0 Then
                     Dim i1 As Integer = 0
                     Dim i As Integer
@@ -1362,7 +1353,7 @@ Class Game_Structure
                     Enemy_Add_new_one(2, 1, 5)
                     Enemy_Add_new_one(3, 1, 9)
                     Enemy_Add_new_one(4, 2, 9)
-                    ' Phase 15 (NUMSTARS) is the boss phase. From here Game_Playing calls
+                    ' Phase 15 is the boss phase. From here Game_Playing calls
                     ' SuperEnemy_Move instead of Fases_IS_new_Fases_Time, so no more waves or
                     ' timed bases are spawned.
                     SuperEnemy_Start()
@@ -1415,8 +1406,8 @@ Class Game_Structure
             Stars_Draw(spr1)
             Stars_Move()
             Bases_Draw(spr1)
-            ' The boss is drawn only in phase NUMSTARS, so phase 16 hides it.
-            If MRfases = NUMSTARS Then SuperEnemy_Draw(spr1)
+            ' The boss is drawn only in phase 15, so phase 16 hides it.
+            If MRfases = 15 Then SuperEnemy_Draw(spr1)
             Upgrades_Draw(spr1)
             Enemy_Draw(spr1)
             MyBombs_Draw(spr1)
@@ -1447,13 +1438,13 @@ Class Game_Structure
                         spr1.Draw(spr_Nave, Get_Sprite(6), Vector3.Empty, New Vector3(Xnav + 20, yNav + 20, 0), System.Drawing.Color.White.ToArgb)
                         spr1.Draw(spr_Nave, Get_Sprite(7), Vector3.Empty, New Vector3(Xnav - 50, yNav - 5, 0), System.Drawing.Color.White.ToArgb)
                         spr1.Draw(spr_Nave, Get_Sprite(8), Vector3.Empty, New Vector3(Xnav, yNav - 5, 0), System.Drawing.Color.White.ToArgb)
-                        spr1.Draw(spr_Nave, Get_Sprite(4), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                        spr1.Draw(spr_Nave, Get_Sprite(4), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
                         spr1.Draw(spr_Bombs, Get_Sprite_bomb(12 + Rnd() * 1), Vector3.Empty, New Vector3(Xnav - 20, yNav + 50, 0), System.Drawing.Color.White.ToArgb)
                         spr1.Draw(spr_Bombs, Get_Sprite_bomb(12 + Rnd() * 1), Vector3.Empty, New Vector3(Xnav, yNav + 50, 0), System.Drawing.Color.White.ToArgb)
 
                     End If
                     If Ship_Type < 5 Then
-                        spr1.Draw(spr_Nave, Get_Sprite(Ship_Type), Vector3.Empty, New Vector3(Xnav - maxBadBombs, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
+                        spr1.Draw(spr_Nave, Get_Sprite(Ship_Type), Vector3.Empty, New Vector3(Xnav - 25, yNav - 37, 0), System.Drawing.Color.White.ToArgb)
                         spr1.Draw(spr_Bombs, Get_Sprite_bomb(12 + Rnd() * 1), Vector3.Empty, New Vector3(Xnav - 10, yNav + 22, 0), System.Drawing.Color.White.ToArgb)
                     End If
                 End If
@@ -1461,7 +1452,7 @@ Class Game_Structure
 
                     ' Sixteen passes of three sprites scatter 48 explosion images per frame across
                     ' x 0 to 440, inside a 40 px tall band.
-                    For j = 0 To NUMSTARS
+                    For j = 0 To 15
                         ' The blast band climbs 40 px per frame above the ship. At superBomb 7 it
                         ' is 40 px above yNav; at 19 it is 520 px above.
                         ycoord = yNav - 40 * (superBomb - 6)
@@ -1559,7 +1550,7 @@ Class Game_Structure
         Try
 
             Ship_Playing() 'moving the ship in a different way
-            If MRfases = NUMSTARS Then ' is the final stage with super enemy
+            If MRfases = 15 Then ' is the final stage with super enemy
                 SuperEnemy_Move()
             Else
                 Fases_IS_new_Fases_Time()
@@ -1784,7 +1775,7 @@ Class Game_Structure
 
     Sub SuperEnemy_Check_MyBombs()
         Try
-            If MRfases = NUMSTARS Then
+            If MRfases = 15 Then
                 Dim i As Integer
                 Dim i1 As Integer
                 For i = 0 To Num_MY_BOMBS
@@ -1806,7 +1797,7 @@ Class Game_Structure
                 Next i
                 If Not SupEnem.Is_alive Then
                     ' Phase 16 stops the boss drawing and these checks, which test MRfases =
-                    ' NUMSTARS, and the level is then marked won.
+                    ' 15, and the level is then marked won.
                     MRfases = 16
                     Game_Set_Win()
                 End If
@@ -1907,7 +1898,7 @@ Class Game_Structure
 
             For i = 0 To MaxUpdates - 1
                 If BTU(i).State = 1 Then
-                    bol1 = MR_CheckRect(BTU(i).X, BTU(i).Y, Xnav - maxBadBombs, yNav - 37, SprW, SprH)
+                    bol1 = MR_CheckRect(BTU(i).X, BTU(i).Y, Xnav - 25, yNav - 37, SprW, SprH)
                     If bol1 Then
                         BTU(i).State = 0
                         Sound_Play(5)
