@@ -284,7 +284,7 @@ Class Game_Structure
             Game_Device = MRDevice
             Sound_Load()
             Dim i As Integer
-            For i = 0 To NUM_MY_BOMBSmax
+            For i = 0 To Num_MY_BOMBSMAX
                 Bombs(i) = New Bombs_Class
             Next i
             For i = 0 To NUMSTARS
@@ -828,7 +828,7 @@ Class Game_Structure
     Sub MyBombs_Reset()
         Try
             Dim i As Integer
-            For i = 0 To NUM_MY_BOMBSmax
+            For i = 0 To Num_MY_BOMBSMAX
                 Bombs(i).State = 0
             Next i
         Catch ex As Exception
@@ -1596,7 +1596,7 @@ Class Game_Structure
     Sub Move_My_Bombs()
         Try
             Dim i As Integer
-            For i = 0 To NUM_MY_BOMBS
+            For i = 0 To Num_MY_BOMBS
                 Bombs(i).Move()
             Next i
         Catch ex As Exception
@@ -1625,7 +1625,7 @@ Class Game_Structure
                 ' Called for every slot, visible or not.
                 Ben(i).MoveEnemy(Xnav, yNav)
                 If Ben(i).Visible And Ben(i).dead = 0 Then
-                    If Ben(i).y < yNav Then
+                    If Ben(i).Y < yNav Then
                         If Math.Abs(Ben(i).X - Xnav) < 60 Then
                             ' The cap is alien type + 1, so type 0 can keep two bombs tagged and
                             ' type 4 six.
