@@ -105,7 +105,7 @@ Class Enemy_Info
         Dim ang1, dx, dy As Double
         If dead = 0 Then
             If speed > 0 Then
-                ang1 = ang * 0.017453292519943295
+                ang1 = ang * (Math.PI / 180)
                 dx = Math.Cos(ang1) * speed
                 dy = Math.Sin(ang1) * speed
                 ' Adding a Double to an Integer rounds. At speed 1 and 45 degrees, 0.707 rounds up
@@ -121,7 +121,7 @@ Class Enemy_Info
     Public Sub MoveEnemy_Follow(ByVal xnav As Integer, ByVal ynav As Integer)   ' Xnav, Ynav = X,y player
         Dim xd As Double
         Dim yd As Double
-        Dim dist, abssx As Double
+        Dim dist As Double
         Dim angRad As Double
         Dim b1, b2 As Integer
         Try
@@ -151,7 +151,6 @@ Class Enemy_Info
             End If
 
 
-            angM = Convert.ToInt32(Math.Round(angM, 0))
             ' now look where shut to go 
             If ang > angM Then
                 b1 = ang - angM
@@ -171,9 +170,8 @@ Class Enemy_Info
                 End If
             End If
 
-            abssx = Math.Abs(dist)
             ' Check if Enemy in position
-            If abssx < 50 Then
+            If dist < 50 Then
                 ' move unil at  end screen 
                 If Type_Alien = 0 Then
                     XDes = xnav

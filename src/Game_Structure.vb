@@ -249,15 +249,9 @@ Class Game_Structure
 
     'sound from internal file
     Public Function Sound_Load_Assembly(ByVal str1 As String) As Sound
-        Dim Asm = Me.GetType.Assembly
-
         ' GetManifestResourceStream returns Nothing for a name that is not embedded; names are the
         ' root namespace plus the file name.
-        Dim streamx As System.IO.Stream = Asm.GetManifestResourceStream(str1)
-
-        Dim soundx As New Sound(streamx)
-
-        Return soundx
+        Return New Sound(Me.GetType.Assembly.GetManifestResourceStream(str1))
 
     End Function
 
@@ -414,9 +408,8 @@ Class Game_Structure
             Dim lx As Integer
             Dim LLx As Integer
             LLx = Int(num1 / Spr_X_Line)
-            lx = Int(num1 Mod Spr_X_Line)
-            Dim recty As New Rectangle(lx * SprW, LLx * SprH, SprW, SprH)
-            Return recty
+            lx = num1 Mod Spr_X_Line
+            Return New Rectangle(lx * SprW, LLx * SprH, SprW, SprH)
         Catch ex As Exception
             MsgBox("Get_Sprite:" & ex.Message)
         End Try
@@ -428,9 +421,8 @@ Class Game_Structure
             Dim lx As Integer
             Dim LLx As Integer
             LLx = Int(num1 / lines)
-            lx = Int(num1 Mod lines)
-            Dim recty As New Rectangle(lx * sW, LLx * sh, sW, sh)
-            Return recty
+            lx = num1 Mod lines
+            Return New Rectangle(lx * sW, LLx * sh, sW, sh)
         Catch ex As Exception
             MsgBox("Get_Sprite_SX:" & ex.Message)
         End Try
@@ -442,9 +434,8 @@ Class Game_Structure
             Dim lx As Integer
             Dim LLx As Integer
             LLx = Int(num1 / lines)
-            lx = Int(num1 Mod lines)
-            Dim recty As New Rectangle(lx * sW, Add1 + LLx * sh, sW, sh)
-            Return recty
+            lx = num1 Mod lines
+            Return New Rectangle(lx * sW, Add1 + LLx * sh, sW, sh)
         Catch ex As Exception
             MsgBox("Get_Sprite_SX_add:" & ex.Message)
         End Try
@@ -456,9 +447,8 @@ Class Game_Structure
             Dim lx As Integer
             Dim LLx As Integer
             LLx = Int(num1 / 6)
-            lx = Int(num1 Mod 6)
-            Dim recty As New Rectangle(lx * 20, LLx * 20, 20, 20)
-            Return recty
+            lx = num1 Mod 6
+            Return New Rectangle(lx * 20, LLx * 20, 20, 20)
         Catch ex As Exception
             MsgBox("Get_Sprite_bomb:" & ex.Message)
         End Try
@@ -1372,7 +1362,7 @@ Class Game_Structure
     Sub Game_Draw_Start(ByVal spr1 As Sprite)
         Try
             Dim bol1 As Boolean
-            GameStatus_counter += -1
+            GameStatus_counter -= 1
             If GameStatus_counter <= 0 Then
                 GameStatus = 2
                 Exit Sub
@@ -1385,9 +1375,7 @@ Class Game_Structure
                 bol1 = True
             End If
             If bol1 Then
-                Dim str1 As String
-                str1 = "Level " & levelX
-                Game_Font_BIG.DrawText(spr1, str1, New Rectangle(0, 320, 480, 60), DrawTextFormat.Center, System.Drawing.Color.White)
+                Game_Font_BIG.DrawText(spr1, "Level " & levelX, New Rectangle(0, 320, 480, 60), DrawTextFormat.Center, System.Drawing.Color.White)
 
             End If
         Catch ex As Exception
@@ -1574,7 +1562,7 @@ Class Game_Structure
 
             Upgrades_Check_to_ship()
 
-            If Invulnerable_Status > 0 Then Invulnerable_Status += -1
+            If Invulnerable_Status > 0 Then Invulnerable_Status -= 1
 
         Catch ex As Exception
             MsgBox("Game_Playing:" & ex.Message)
@@ -1694,7 +1682,7 @@ Class Game_Structure
             SupEnem.Reset(levelX * 3)
             SupEnem.visible = v1
             SupEnem.X = 200
-            SupEnem.Y = 0 - 200
+            SupEnem.Y = -200
             SupEnem.Xdes = 400
         Catch ex As Exception
             MsgBox("SuperEnemy_Reset:" & ex.Message)
@@ -1959,7 +1947,6 @@ Class Game_Structure
         Try
             Dim i1 As Integer
             Dim i As Integer
-            i = 0
             While STR1.Length < l1
                 STR1 = "0" & STR1
             End While

@@ -59,15 +59,11 @@ Module License
     Public Function MR_CheckRect(ByVal x1 As Integer, ByVal y1 As Integer, ByVal xa As Integer, ByVal ya As Integer, ByVal w1 As Integer, ByVal h1 As Integer) As Boolean
         Dim MRx2 As Integer
         Dim MRy2 As Integer
-        Dim MRx3 As Integer
-        Dim MRy3 As Integer
 
         MRx2 = (xa + w1)
         MRy2 = (ya + h1)
-        MRx3 = (x1)
-        MRy3 = (y1)
-        If MRx3 >= xa And MRx3 <= MRx2 Then
-            If (MRy3 >= ya And MRy3 <= MRy2) Then
+        If x1 >= xa And x1 <= MRx2 Then
+            If (y1 >= ya And y1 <= MRy2) Then
                 Return True
             End If
 

@@ -27,10 +27,9 @@ Module MRLib
     End Function
 
     ''' <summary>
-    ''' The texture is returned as Object, so callers must cast it. The bitmap is re-encoded in im1
-    ''' before loading.
+    ''' The bitmap is re-encoded in im1 before loading.
     ''' </summary>
-    Public Function Load_Texture_Stream(ByVal Xdevice As Device, ByVal img As Bitmap, ByVal w1 As Integer, ByVal h1 As Integer, ByVal im1 As Imaging.ImageFormat) As Object
+    Public Function Load_Texture_Stream(ByVal Xdevice As Device, ByVal img As Bitmap, ByVal w1 As Integer, ByVal h1 As Integer, ByVal im1 As Imaging.ImageFormat) As Texture
         Dim colKey As Color = Color.FromArgb(0, 255, 0)
         Dim ms As New IO.MemoryStream()
         img.Save(ms, im1)
@@ -40,7 +39,7 @@ Module MRLib
         Return TextureLoader.FromStream(Xdevice, ms, CInt(ms.Length), w1, h1, 0, Usage.None, Format.Unknown, Pool.Managed, Filter.None, Filter.None, colKey.ToArgb())
     End Function
 
-    Public Function Load_Texture_Stream_Transparent(ByVal Xdevice As Device, ByVal img As Bitmap, ByVal w1 As Integer, ByVal h1 As Integer, ByVal im1 As Imaging.ImageFormat) As Object
+    Public Function Load_Texture_Stream_Transparent(ByVal Xdevice As Device, ByVal img As Bitmap, ByVal w1 As Integer, ByVal h1 As Integer, ByVal im1 As Imaging.ImageFormat) As Texture
         Dim colKey As Color = Color.FromArgb(0, 255, 0)
         Dim ms As New IO.MemoryStream()
         img.Save(ms, im1)

@@ -50,7 +50,7 @@ Module MRSCores
     ''' they are, and entries with equal points are not swapped.
     ''' </summary>
     Public Sub OrdinaScore()
-        Dim cs1 As MXScores = New MXScores(Date.Today, 0, 0)
+        Dim cs1 As MXScores
 
         If SCor.Length - 1 > 0 Then
             For i = 0 To SCor.Length - 1

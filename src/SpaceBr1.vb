@@ -108,24 +108,19 @@ Partial Class SpaceBr1
 
     Public Sub Load_Menu_Textures_and_Sound()
 
-        Dim MySound_Play_Bip As System.IO.Stream
-        Dim MySound_Play_Blurp As System.IO.Stream
-
         Try
-            MySound_Play_Bip = Me.GetType().Assembly.GetManifestResourceStream("MR_SpaceBR1.Menu_ufo_x.wav")
-            Menusound(0) = New Sound(MySound_Play_Bip)
+            Menusound(0) = New Sound(Me.GetType().Assembly.GetManifestResourceStream("MR_SpaceBR1.Menu_ufo_x.wav"))
 
-            MySound_Play_Blurp = Me.GetType().Assembly.GetManifestResourceStream("MR_SpaceBR1.Menu_blurp_x.wav")
-            Menusound(1) = New Sound(MySound_Play_Blurp)
+            Menusound(1) = New Sound(Me.GetType().Assembly.GetManifestResourceStream("MR_SpaceBR1.Menu_blurp_x.wav"))
 
 
             ' The background is 480x640, and all menu coordinates assume that size.
-            MR_Background_Menu = CType(MRLib.Load_Texture_Stream(MRDevice, My.Resources.Menu_Back, 480, 640, Imaging.ImageFormat.Jpeg), Direct3D.Texture)
-            MR_Button_License_Empty = CType(MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_empty, 56, 55, Imaging.ImageFormat.Jpeg), Direct3D.Texture)
-            MR_Button_License_Canc = CType(MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_canc, 56, 55, Imaging.ImageFormat.Jpeg), Direct3D.Texture)
+            MR_Background_Menu = MRLib.Load_Texture_Stream(MRDevice, My.Resources.Menu_Back, 480, 640, Imaging.ImageFormat.Jpeg)
+            MR_Button_License_Empty = MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_empty, 56, 55, Imaging.ImageFormat.Jpeg)
+            MR_Button_License_Canc = MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_canc, 56, 55, Imaging.ImageFormat.Jpeg)
 
-            MR_Button_Little = CType(MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_OK, 116, 55, Imaging.ImageFormat.Jpeg), Direct3D.Texture)
-            MR_Button_big = CType(MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_menu, 300, 90, Imaging.ImageFormat.Jpeg), Direct3D.Texture)
+            MR_Button_Little = MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_OK, 116, 55, Imaging.ImageFormat.Jpeg)
+            MR_Button_big = MRLib.Load_Texture_Stream(MRDevice, My.Resources.Button_menu, 300, 90, Imaging.ImageFormat.Jpeg)
 
 
             ' Played on every load, including the return from a game.
@@ -290,7 +285,6 @@ Partial Class SpaceBr1
         Dim Multiplier As Integer
 
         Dim i2 As Integer
-        Dim i3 As String
         Dim Score_Level As String
 
         Dim Max_Score As Integer
@@ -425,8 +419,6 @@ Partial Class SpaceBr1
                 Case 3
 
                     d3dFont_Med.DrawText(MRsprite, "Information", New Rectangle(0, 150, 480, 60), DrawTextFormat.Center, Color.White)
-
-                    i3 = ""
 
                     d3dFont_Med.DrawText(MRsprite, My.Resources.String_Information, New Rectangle(0, 200, 480, 400), DrawTextFormat.Center, Color.White)
 

@@ -114,9 +114,9 @@ Class Super_Enemy
     End Sub
     ''' <summary>
     ''' Shield scales with num1: Head and Pancia get 3x, Defense 1x and the rest 2x. With num1 = 4:
-    ''' Head 12, masks 8, Defense 4. num1 is Object, so these products are late-bound.
+    ''' Head 12, masks 8, Defense 4.
     ''' </summary>
-    Public Sub Reset(ByVal num1 As Object)
+    Public Sub Reset(ByVal num1 As Integer)
 
         Head.Reset(num1 * 3)
         Head_mask.Reset(num1 * 2)
