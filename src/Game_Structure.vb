@@ -405,11 +405,11 @@ Class Game_Structure
     ' get the rectangle to select the right portion of a sprite with the corresponding number 
     Public Function Get_Sprite(ByVal num1 As Integer) As Rectangle
         Try
-            Dim lx As Integer
-            Dim LLx As Integer
-            LLx = Int(num1 / Spr_X_Line)
-            lx = num1 Mod Spr_X_Line
-            Return New Rectangle(lx * SprW, LLx * SprH, SprW, SprH)
+            Dim Column As Integer
+            Dim Row As Integer
+            Row = Int(num1 / Spr_X_Line)
+            Column = num1 Mod Spr_X_Line
+            Return New Rectangle(Column * SprW, Row * SprH, SprW, SprH)
         Catch ex As Exception
             MsgBox("Get_Sprite:" & ex.Message)
         End Try
@@ -418,11 +418,11 @@ Class Game_Structure
     ' get the rectangle to select the right portion of a sprite with the corresponding number and a different sizex and size y and the number of lines in y
     Public Function Get_Sprite_SX(ByVal num1 As Integer, ByVal sW As Integer, ByVal sh As Integer, ByVal lines As Integer) As Rectangle
         Try
-            Dim lx As Integer
-            Dim LLx As Integer
-            LLx = Int(num1 / lines)
-            lx = num1 Mod lines
-            Return New Rectangle(lx * sW, LLx * sh, sW, sh)
+            Dim Column As Integer
+            Dim Row As Integer
+            Row = Int(num1 / lines)
+            Column = num1 Mod lines
+            Return New Rectangle(Column * sW, Row * sh, sW, sh)
         Catch ex As Exception
             MsgBox("Get_Sprite_SX:" & ex.Message)
         End Try
@@ -431,11 +431,11 @@ Class Game_Structure
     ' get the rectangle to select the right portion of a sprite with the corresponding number and a different sizex and size y and the number of lines in y
     Public Function Get_Sprite_SX_add(ByVal num1 As Integer, ByVal sW As Integer, ByVal sh As Integer, ByVal lines As Integer, ByVal Add1 As Integer) As Rectangle
         Try
-            Dim lx As Integer
-            Dim LLx As Integer
-            LLx = Int(num1 / lines)
-            lx = num1 Mod lines
-            Return New Rectangle(lx * sW, Add1 + LLx * sh, sW, sh)
+            Dim Column As Integer
+            Dim Row As Integer
+            Row = Int(num1 / lines)
+            Column = num1 Mod lines
+            Return New Rectangle(Column * sW, Add1 + Row * sh, sW, sh)
         Catch ex As Exception
             MsgBox("Get_Sprite_SX_add:" & ex.Message)
         End Try
@@ -444,11 +444,11 @@ Class Game_Structure
     ' get the rectangle to select the right portion of a sprite with the corresponding number 
     Public Function Get_Sprite_bomb(ByVal num1 As Integer) As Rectangle
         Try
-            Dim lx As Integer
-            Dim LLx As Integer
-            LLx = Int(num1 / 6)
-            lx = num1 Mod 6
-            Return New Rectangle(lx * 20, LLx * 20, 20, 20)
+            Dim Column As Integer
+            Dim Row As Integer
+            Row = Int(num1 / 6)
+            Column = num1 Mod 6
+            Return New Rectangle(Column * 20, Row * 20, 20, 20)
         Catch ex As Exception
             MsgBox("Get_Sprite_bomb:" & ex.Message)
         End Try
@@ -1258,12 +1258,12 @@ Class Game_Structure
             ' set in Level_Start.
             If MRfases > 0 And MRfases < 15 Then
                 If MRfasesCounter = 0 Then
-                    Dim i1 As Integer = 0
+                    Dim Visible_Aliens As Integer = 0
                     Dim i As Integer
                     For i = 0 To maxEnemy
-                        If Ben(i).Visible Then i1 += 1
+                        If Ben(i).Visible Then Visible_Aliens += 1
                     Next
-                    If i1 = 0 Then
+                    If Visible_Aliens = 0 Then
                         Fases_Go_To_New_Fases(50)
                     End If
                 End If
@@ -1388,7 +1388,7 @@ Class Game_Structure
         Try
 
             Dim j As Integer
-            Dim par1 As String
+            Dim Ship_Name As String
             Dim bol1 As Boolean
             Dim ycoord As Integer
             Stars_Draw(spr1)
@@ -1464,23 +1464,23 @@ Class Game_Structure
             Game_Write_Numbers(spr1, Punti, 8, 22, 10)
 
             Game_Write_Numbers(spr1, NumMy_Destructive_Bombs, 60, 640 - 30, 3)
-            par1 = ""
+            Ship_Name = ""
 
             Select Case Ship_Type
                 Case 0
-                    par1 = "Ltl-N1"
+                    Ship_Name = "Ltl-N1"
                 Case 1
-                    par1 = "Dbl-P2"
+                    Ship_Name = "Dbl-P2"
                 Case 2
-                    par1 = "Tri-X3"
+                    Ship_Name = "Tri-X3"
                 Case 3
-                    par1 = "FVM-Z5"
+                    Ship_Name = "FVM-Z5"
                 Case 4
-                    par1 = "SVN-7W"
+                    Ship_Name = "SVN-7W"
                 Case 5
-                    par1 = "BR1-1R"
+                    Ship_Name = "BR1-1R"
             End Select
-            String_Draw_Little(spr1, par1, 205, 640 - 30)
+            String_Draw_Little(spr1, Ship_Name, 205, 640 - 30)
 
             ' Draws Lives - 1 icons, the lives in reserve; none at one life.
             For j = 0 To Lives - 2

@@ -282,12 +282,12 @@ Partial Class SpaceBr1
     Public Sub GameRender()
 
 
-        Dim Multiplier As Integer
+        Dim Button_Index As Integer
 
         Dim i2 As Integer
-        Dim Score_Level As String
+        Dim Cell_Text As String
 
-        Dim Max_Score As Integer
+        Dim Last_Row As Integer
 
 
         Try
@@ -311,24 +311,24 @@ Partial Class SpaceBr1
 
             If MainScreen = 0 Or MainScreen = 1 Then
 
-                For Multiplier = 0 To 3
+                For Button_Index = 0 To 3
 
                     ' Buttons start at -205 or 395 and move 15 per frame, so each reaches X = 95
                     ' after exactly 20 frames (-205 + 20*15 = 95). A step that does not divide 300
                     ' would leave them jumping around 95 instead of stopping.
-                    If MRB(Multiplier).X < 95 Then
+                    If MRB(Button_Index).X < 95 Then
 
-                        MRB(Multiplier).X += 15
-
-                    End If
-
-                    If MRB(Multiplier).X > 95 Then
-
-                        MRB(Multiplier).X -= 15
+                        MRB(Button_Index).X += 15
 
                     End If
 
-                Next Multiplier
+                    If MRB(Button_Index).X > 95 Then
+
+                        MRB(Button_Index).X -= 15
+
+                    End If
+
+                Next Button_Index
 
                 ' Trial text appears only when ck1 is False: a positive count shows days left, 0
                 ' shows expiry, any other value shows nothing.
@@ -352,30 +352,30 @@ Partial Class SpaceBr1
 
                 If MainScreen <> 5 Then
 
-                    For Multiplier = 0 To 3
+                    For Button_Index = 0 To 3
 
                         ' Even buttons leave to the left and odd ones to the right at 45 per frame
                         ' until they are off a 480-wide screen. From 95 the left ones stop after 9
                         ' frames, at -310.
-                        If Multiplier Mod 2 = 0 Then
+                        If Button_Index Mod 2 = 0 Then
 
-                            If MRB(Multiplier).X > -305 Then
+                            If MRB(Button_Index).X > -305 Then
 
-                                MRB(Multiplier).X -= 45
+                                MRB(Button_Index).X -= 45
 
                             End If
 
                         Else
 
-                            If MRB(Multiplier).X < 495 Then
+                            If MRB(Button_Index).X < 495 Then
 
-                                MRB(Multiplier).X += 45
+                                MRB(Button_Index).X += 45
 
                             End If
 
                         End If
 
-                    Next Multiplier
+                    Next Button_Index
 
                 End If
             End If
@@ -390,29 +390,27 @@ Partial Class SpaceBr1
 
                     Load_Score()
 
-                    Score_Level = ""
-
-                    Max_Score = SCor.Length - 1
+                    Last_Row = SCor.Length - 1
 
                     ' At most ten rows are listed, 30 pixels apart; an empty score array gives -1
                     ' and draws nothing.
-                    If Max_Score > 9 Then Max_Score = 9 'Fine hard
+                    If Last_Row > 9 Then Last_Row = 9 'Fine hard
 
-                    For i2 = 0 To Max_Score
+                    For i2 = 0 To Last_Row
 
-                        Score_Level = SCor(i2).SDate
+                        Cell_Text = SCor(i2).SDate
                         ' Each text is drawn twice, dark blue one pixel lower right first, as a
                         ' shadow under the white copy.
-                        d3dFont_Med.DrawText(MRsprite, Score_Level, 90, 250 + (i2 * 30), Color.DarkBlue)
-                        d3dFont_Med.DrawText(MRsprite, Score_Level, 89, 249 + (i2 * 30), Color.White)
+                        d3dFont_Med.DrawText(MRsprite, Cell_Text, 90, 250 + (i2 * 30), Color.DarkBlue)
+                        d3dFont_Med.DrawText(MRsprite, Cell_Text, 89, 249 + (i2 * 30), Color.White)
 
-                        Score_Level = SCor(i2).Level
-                        d3dFont_Med.DrawText(MRsprite, "Lev:" & Score_Level, 180, 250 + (i2 * 30), Color.DarkBlue)
-                        d3dFont_Med.DrawText(MRsprite, "Lev:" & Score_Level, 179, 249 + (i2 * 30), Color.White)
+                        Cell_Text = SCor(i2).Level
+                        d3dFont_Med.DrawText(MRsprite, "Lev:" & Cell_Text, 180, 250 + (i2 * 30), Color.DarkBlue)
+                        d3dFont_Med.DrawText(MRsprite, "Lev:" & Cell_Text, 179, 249 + (i2 * 30), Color.White)
 
-                        Score_Level = SCor(i2).Punti
-                        d3dFont_Med.DrawText(MRsprite, Score_Level, 280, 250 + (i2 * 30), Color.DarkBlue)
-                        d3dFont_Med.DrawText(MRsprite, Score_Level, 279, 249 + (i2 * 30), Color.White)
+                        Cell_Text = SCor(i2).Punti
+                        d3dFont_Med.DrawText(MRsprite, Cell_Text, 280, 250 + (i2 * 30), Color.DarkBlue)
+                        d3dFont_Med.DrawText(MRsprite, Cell_Text, 279, 249 + (i2 * 30), Color.White)
 
                     Next i2
 
@@ -430,7 +428,7 @@ Partial Class SpaceBr1
                     d3dFont_BIG.DrawText(MRsprite, STR_License, New Rectangle(0, 190, 480, 60), DrawTextFormat.Center, Color.White)
 
                     Dim iix As Integer = 0
-                    Dim Write_Big_String As String
+                    Dim Key_Char As String
 
 
                     Dim i As Integer
@@ -446,15 +444,15 @@ Partial Class SpaceBr1
 
 
                             If iix < 10 Then
-                                Write_Big_String = iix
+                                Key_Char = iix
                             Else
-                                Write_Big_String = Chr(65 + (iix - 10))
+                                Key_Char = Chr(65 + (iix - 10))
                             End If
 
                             MRsprite.Draw(MR_Button_License_Empty, Microsoft.WindowsMobile.DirectX.Vector3.Empty, _
                                   New Vector3(50 + (i4 * 65), 270 + (i * 60), 0), Color.White.ToArgb())
 
-                            d3dFont_BIG.DrawText(MRsprite, Write_Big_String, New Rectangle(50 + (i4 * 65), 270 + (i * 60), 55, 55), DrawTextFormat.Center, Color.Black)
+                            d3dFont_BIG.DrawText(MRsprite, Key_Char, New Rectangle(50 + (i4 * 65), 270 + (i * 60), 55, 55), DrawTextFormat.Center, Color.Black)
 
                             iix += 1
 
@@ -475,16 +473,16 @@ Partial Class SpaceBr1
 
             If MainScreen < 5 Then
 
-                For Multiplier = 0 To 3
+                For Button_Index = 0 To 3
 
-                    If MRB(Multiplier).visible = True Then
+                    If MRB(Button_Index).visible = True Then
 
                         MRsprite.Draw(MR_Button_big, Microsoft.WindowsMobile.DirectX.Vector3.Empty, _
-                                   New Vector3(MRB(Multiplier).X, MRB(Multiplier).y, 0), Color.White.ToArgb())
+                                   New Vector3(MRB(Button_Index).X, MRB(Button_Index).y, 0), Color.White.ToArgb())
 
                     End If
 
-                Next Multiplier
+                Next Button_Index
 
                 Draw_Cool_Text(MRsprite, "NEW GAME", MRB(0).X, MRB(0).y, 300, 90)
                 Draw_Cool_Text(MRsprite, "SCORES", MRB(1).X, MRB(1).y, 300, 90)
@@ -894,7 +892,7 @@ Partial Class SpaceBr1
 
         Dim i2 As Integer
         Dim ix As Integer = 0
-        Dim Write_Big_String As String
+        Dim Key_Char As String
 
         ' Same grid as the keypad drawn in GameRender case 4; a tap inside a key appends its
         ' character.
@@ -903,14 +901,14 @@ Partial Class SpaceBr1
 
 
                 If ix < 10 Then
-                    Write_Big_String = ix
+                    Key_Char = ix
                 Else
-                    Write_Big_String = Chr(65 + (ix - 10))
+                    Key_Char = Chr(65 + (ix - 10))
                 End If
 
                 If License.MR_CheckRect(XO, YO, 50 + (i2 * 65), 270 + (i * 60), 55, 55) = True Then
 
-                    STR_License += Write_Big_String
+                    STR_License += Key_Char
 
 
                 End If
